@@ -1012,6 +1012,10 @@ Public Class UCEscogeNombreFichero
         TextBoxEntrada.ZMenuEdicionCortar()
     End Sub
 
+    Private Sub CopiarToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopiarToolStripMenuItem.Click
+        TextBoxEntrada.ZMenuEdicionCopiar()
+    End Sub
+
     Private Sub PegarToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PegarToolStripMenuItem.Click
         TextBoxEntrada.ZMenuEdicionPegar()
     End Sub
@@ -1025,7 +1029,7 @@ Public Class UCEscogeNombreFichero
     End Sub
 
     Private Sub CopiarTodoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopiarTodoToolStripMenuItem.Click
-        TextBoxEntrada.ZMenuEdicionCopiar()
+        TextBoxEntrada.ZMenuEdicionCopiarTodo()
     End Sub
 
 

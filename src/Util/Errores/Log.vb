@@ -86,7 +86,7 @@ Namespace Util.Errores
             ' Each failure writes its report to My.Application.Log before throwing. The reason is
             ' kept there even if the caller catches the exception.
             If String.IsNullOrEmpty(pValorApplicationExecutablePath) Then
-                Using Informe As New IO.StringWriter(CultureInfo.CurrentCulture)
+                Using Informe As New StringWriter(CultureInfo.CurrentCulture)
                     Informe.WriteLine("ERROR EN:  =>" & System.Reflection.MethodBase.GetCurrentMethod().Module.Name & ">" & System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name & ">" & System.Reflection.MethodBase.GetCurrentMethod().Name)
                     Informe.Write(" =>" & DateTime.Now.ToUniversalTime.ToString(CultureInfo.CurrentCulture))
                     Informe.Write("|" & System.Windows.Forms.SystemInformation.UserName)
@@ -104,7 +104,7 @@ Namespace Util.Errores
             ' instead of ArgumentNullException.
             Dim NombreProgramaEjecutable As String = System.IO.Path.GetFileNameWithoutExtension(pValorApplicationExecutablePath)
             If String.IsNullOrEmpty(NombreProgramaEjecutable) Then
-                Using Informe As New IO.StringWriter(CultureInfo.CurrentCulture)
+                Using Informe As New StringWriter(CultureInfo.CurrentCulture)
                     Informe.WriteLine("ERROR EN:  =>" & System.Reflection.MethodBase.GetCurrentMethod().Module.Name & ">" & System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name & ">" & System.Reflection.MethodBase.GetCurrentMethod().Name)
                     Informe.Write(" =>" & DateTime.Now.ToUniversalTime.ToString(CultureInfo.CurrentCulture))
                     Informe.Write("|" & System.Windows.Forms.SystemInformation.UserName)
@@ -128,7 +128,7 @@ Namespace Util.Errores
             ' Only null or empty is rejected. Any other text goes straight into the folder path
             ' below.
             If String.IsNullOrEmpty(pVersionProgramaEjecutable) Then
-                Using Informe As New IO.StringWriter(CultureInfo.CurrentCulture)
+                Using Informe As New StringWriter(CultureInfo.CurrentCulture)
                     Informe.WriteLine("ERROR EN:  =>" & System.Reflection.MethodBase.GetCurrentMethod().Module.Name & ">" & System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name & ">" & System.Reflection.MethodBase.GetCurrentMethod().Name)
                     Informe.Write(" =>" & DateTime.Now.ToUniversalTime.ToString(CultureInfo.CurrentCulture))
                     Informe.Write("|" & System.Windows.Forms.SystemInformation.UserName)
@@ -167,7 +167,7 @@ Namespace Util.Errores
                 End If
                 Return NombreFicheroLog
             Catch ex As Exception
-                Using Informe As New IO.StringWriter(CultureInfo.CurrentCulture)
+                Using Informe As New StringWriter(CultureInfo.CurrentCulture)
                     Informe.WriteLine("ERROR EN:  =>" & System.Reflection.MethodBase.GetCurrentMethod().Module.Name & ">" & System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name & ">" & System.Reflection.MethodBase.GetCurrentMethod().Name)
                     Informe.Write(" =>" & DateTime.Now.ToUniversalTime.ToString(CultureInfo.CurrentCulture))
                     Informe.Write("|" & System.Windows.Forms.SystemInformation.UserName)
@@ -243,7 +243,7 @@ Namespace Util.Errores
                             File.Copy(nombreFicheroLog, NombreFicheroBackup, True)
                             ' crear el texto que se va a escribir con el motivo del 
                             ' borrado del fichero log
-                            Using MensajeLogBorrado As New IO.StringWriter(CultureInfo.CurrentCulture)
+                            Using MensajeLogBorrado As New StringWriter(CultureInfo.CurrentCulture)
                                 MensajeLogBorrado.WriteLine(";Mantenimiento automático del fichero")
                                 MensajeLogBorrado.WriteLine("; * Con fecha " & DateTime.Now.ToUniversalTime.ToString(CultureInfo.CurrentCulture))
                                 MensajeLogBorrado.WriteLine("; * Se ha borrado del fichero LOG porque: ")
@@ -326,7 +326,7 @@ Namespace Util.Errores
                 Catch ex As Exception
                     ' A failure during the check or the rotation is logged and rethrown. Write
                     ' then never reaches the append for that message.
-                    Using InformeError As New IO.StringWriter(CultureInfo.CurrentCulture)
+                    Using InformeError As New StringWriter(CultureInfo.CurrentCulture)
                         InformeError.WriteLine("-----------------------------------------------------")
                         InformeError.WriteLine("Clase =" & System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name)
                         InformeError.WriteLine("FECHA (UTC)  : " & DateTime.Now.ToUniversalTime.ToString(CultureInfo.CurrentCulture))
@@ -400,7 +400,7 @@ Namespace Util.Errores
                 SW6.Close()
                 fs6.Close()
             Catch ex As Exception
-                Using Informe As New IO.StringWriter(CultureInfo.CurrentCulture)
+                Using Informe As New StringWriter(CultureInfo.CurrentCulture)
                     Informe.WriteLine("-----------------------------------------------------")
                     Informe.WriteLine("Clase =" & System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name)
                     Informe.WriteLine("FECHA (UTC)  : " & DateTime.Now.ToUniversalTime.ToString(CultureInfo.CurrentCulture))
@@ -599,7 +599,7 @@ Namespace Util.Errores
             ' to exercise the line-break rule of ProcesoEscribirLogEnElFichero. Returns a copy of
             ' everything written, and any exception is appended to that text instead of thrown.
             ' Every write runs the rotation check, so a run can rotate the log.
-            Using Informe As New IO.StringWriter(CultureInfo.CurrentCulture)
+            Using Informe As New StringWriter(CultureInfo.CurrentCulture)
                 Try
                     ' crear instancia con el elemento UnMensaje
                     Dim mensaje As New UnMensaje()

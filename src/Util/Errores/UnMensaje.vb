@@ -173,10 +173,10 @@ Public Class UnMensaje
             '   Mientras que el texto si que tenga contenido y "puntee más de uno" directamente suprimo esos términos Chr(13) y chr(10) del final del texto y asi prevengo ese tipo de problemas...
             While Mensaje.Length > 1 AndAlso Mensaje.EndsWith(Environment.NewLine, StringComparison.CurrentCulture)
                 ' Trimming edits the stored text itself, so every formatter permanently drops
-                ' trailing line breaks. Each pass removes two characters, one Windows line break,
+                ' trailing line breaks. Each pass removes one Environment.NewLine,
                 ' so "abc" followed by two breaks becomes "abc". A later Write then continues
                 ' right after "abc".
-                _MensajeTexto.Remove(_MensajeTexto.Length - 2, 2)
+                _MensajeTexto.Remove(_MensajeTexto.Length - Environment.NewLine.Length, Environment.NewLine.Length)
             End While
 
             'Al final esta cadena guardara en CSV los campos (concatenándolos) separados por el | de esta forma:
@@ -237,7 +237,7 @@ Public Class UnMensaje
             'mensajes cuando no son nada ... 
             '   Mientras que el texto si que tenga contenido y "puntee más de uno" directamente suprimo esos términos Chr(13) y chr(10) del final del texto y asi prevengo ese tipo de problemas...
             While Mensaje.Length > 1 AndAlso Mensaje.EndsWith(Environment.NewLine, StringComparison.CurrentCulture)
-                _MensajeTexto.Remove(_MensajeTexto.Length - 2, 2)
+                _MensajeTexto.Remove(_MensajeTexto.Length - Environment.NewLine.Length, Environment.NewLine.Length)
             End While
 
             If Mensaje.Length > 0 Then
@@ -267,7 +267,7 @@ Public Class UnMensaje
             'mensajes cuando no son nada ... 
             '   Mientras que el texto si que tenga contenido y "puntee más de uno" directamente suprimo esos términos Chr(13) y chr(10) del final del texto y asi prevengo ese tipo de problemas...
             While Mensaje.Length > 1 AndAlso Mensaje.EndsWith(Environment.NewLine, StringComparison.CurrentCulture)
-                _MensajeTexto.Remove(_MensajeTexto.Length - 2, 2)
+                _MensajeTexto.Remove(_MensajeTexto.Length - Environment.NewLine.Length, Environment.NewLine.Length)
             End While
 
             'Al final esta cadena guardara los campos (concatenándolos) separados por el | de esta forma:
@@ -301,7 +301,7 @@ Public Class UnMensaje
             'mensajes cuando no son nada ... 
             '   Mientras que el texto si que tenga contenido y "puntee más de uno" directamente suprimo esos términos Chr(13) y chr(10) del final del texto y asi prevengo ese tipo de problemas...
             While Mensaje.Length > 1 AndAlso Mensaje.EndsWith(Environment.NewLine, StringComparison.CurrentCulture)
-                _MensajeTexto.Remove(_MensajeTexto.Length - 2, 2)
+                _MensajeTexto.Remove(_MensajeTexto.Length - Environment.NewLine.Length, Environment.NewLine.Length)
             End While
 
             'Al final esta cadena guardara en CSV los campos (concatenándolos) separados por el | de esta forma:
