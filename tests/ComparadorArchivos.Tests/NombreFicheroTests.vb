@@ -1,0 +1,82 @@
+''' <summary>
+''' Los trabajos del cuadro de nombre de fichero, tal como esta en la ventana principal.
+''' </summary>
+Public Class NombreFicheroTests
+
+    Private Shared Function TextoInterno(caja As UCEscogeNombreFichero) As UCTextBoxControlBasico
+        Return caja.Controls.OfType(Of UCTextBoxControlBasico)().Single()
+    End Function
+
+    <Fact>
+    Public Sub BotonBorrar_VaciaElNombreYSuError()
+        Using ventana As FormMain = NuevoFormMain()
+            Dim caja As UCEscogeNombreFichero = ventana.UcEscogeNombreFicheroUno
+            caja.ZText = "fichero.txt"
+            caja.ZSetError("El fichero no existe")
+
+            Lanzar(caja.PictureBoxBorrarContenido, "OnClick", EventArgs.Empty)
+
+            Assert.Equal("", caja.ZText)
+            Assert.False(caja.ZSetErrorIconoVisible())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MenuEdicion_CopiarTodoYCopiar()
+        Using ventana As FormMain = NuevoFormMain()
+            Dim caja As UCEscogeNombreFichero = ventana.UcEscogeNombreFicheroUno
+            Dim texto As UCTextBoxControlBasico = TextoInterno(caja)
+            caja.ZText = "/datos/informe.txt"
+            texto.Select(3, 0)
+            Clipboard.Clear()
+
+            caja.CopiarTodoToolStripMenuItem.PerformClick()
+            Assert.Equal("/datos/informe.txt", Clipboard.GetText())
+            Assert.Equal(3, texto.SelectionStart)
+            Assert.Equal(0, texto.SelectionLength)
+
+            texto.Select(1, 5)
+            caja.CopiarToolStripMenuItem.PerformClick()
+            Assert.Equal("datos", Clipboard.GetText())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MenuDisco_CreaElDirectorioYCompruebaElFichero()
+        Dim directorio As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Using ventana As FormMain = NuevoFormMain()
+            Dim caja As UCEscogeNombreFichero = ventana.UcEscogeNombreFicheroUno
+            caja.ZText = Path.Combine(directorio, "fichero.txt")
+
+            caja.CrearElDirectorioSiNoExisteToolStripMenuItem.PerformClick()
+            Assert.True(Directory.Exists(directorio))
+
+            caja.ZSetErrorClear()
+            caja.ComprobarLaExistenciaDelFicheroToolStripMenuItem.PerformClick()
+            Assert.True(caja.ZSetErrorIconoVisible())
+        End Using
+        Directory.Delete(directorio)
+    End Sub
+
+    <Fact>
+    Public Sub ArrastrarYSoltar_PoneLaRutaSuTextoOElTexto()
+        Dim fichero As String = FicheroTemporal(Text.Encoding.ASCII.GetBytes("contenido del fichero"))
+        Using ventana As FormMain = NuevoFormMain()
+            Dim caja As UCEscogeNombreFichero = ventana.UcEscogeNombreFicheroUno
+            Dim texto As UCTextBoxControlBasico = TextoInterno(caja)
+            Dim ficheros As New DataObject(DataFormats.FileDrop, New String() {fichero})
+            Dim todos As DragDropEffects = DragDropEffects.Copy Or DragDropEffects.Link
+
+            Lanzar(texto, "OnDragDrop", New DragEventArgs(ficheros, 1, 0, 0, todos, DragDropEffects.Copy))
+            Assert.Equal(fichero, caja.ZText)
+
+            ' Con Alt el efecto es Link: se pone el texto del fichero.
+            Lanzar(texto, "OnDragDrop", New DragEventArgs(ficheros, 1 + 32, 0, 0, todos, DragDropEffects.Link))
+            Assert.Equal("contenido del fichero", caja.ZText)
+
+            Lanzar(texto, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.Text, "texto soltado"), 1, 0, 0, todos, DragDropEffects.Copy))
+            Assert.Equal("texto soltado", caja.ZText)
+        End Using
+    End Sub
+
+End Class
