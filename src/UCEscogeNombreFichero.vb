@@ -17,6 +17,9 @@ Public Class UCEscogeNombreFichero
         ' Llamada necesaria para el diseñador.
         InitializeComponent()
         ' Agregue cualquier inicialización después de la llamada a InitializeComponent().
+        ' Mono's TextBox keeps its own edit menu as ContextMenu, which would show instead of
+        ' ContextMenuStripBuscarFichero. On .NET ContextMenu is already Nothing.
+        TextBoxEntrada.ContextMenu = Nothing
     End Sub
 
 #End Region

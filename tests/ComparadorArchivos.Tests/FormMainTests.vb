@@ -122,29 +122,29 @@ Public Class FormMainTests
         Assert.Contains("©", derechos)
     End Sub
 
-    <Fact>
-    Public Sub SoporteTecnico_MuestraElMensaje()
+    ''' <summary>
+    ''' Pulsa la opcion de menu y devuelve los textos del MessageBox que abre, tras cerrarlo.
+    ''' </summary>
+    Private Shared Function MensajeDe(opcion As Func(Of FormMain, ToolStripMenuItem), titulo As String) As String
         Dim visto As String = Nothing
         Using ventana As FormMain = NuevoFormMain()
-            AlAbrirse(Function(f) f.Text = "Información", Sub(f)
-                                                              visto = TextosDe(f)
-                                                              f.Close()
-                                                          End Sub)
-            ventana.SoporteTécnicoToolStripMenuItem.PerformClick()
+            AlAbrirse(Function(f) f.Text = titulo, Sub(f)
+                                                      visto = TextosDe(f)
+                                                      f.Close()
+                                                  End Sub)
+            opcion(ventana).PerformClick()
         End Using
-        Assert.Contains("no hay soporte técnico", visto)
+        Return visto
+    End Function
+
+    <Fact>
+    Public Sub SoporteTecnico_MuestraElMensaje()
+        Assert.Contains("no hay soporte técnico", MensajeDe(Function(v) v.SoporteTécnicoToolStripMenuItem, "Información"))
     End Sub
 
     <Fact>
     Public Sub InformarDeUnBug_DaUsuarioYMaquina()
-        Dim visto As String = Nothing
-        Using ventana As FormMain = NuevoFormMain()
-            AlAbrirse(Function(f) f.Text = "Informar de un Bug", Sub(f)
-                                                                     visto = TextosDe(f)
-                                                                     f.Close()
-                                                                 End Sub)
-            ventana.InfromarDeUnBUGOMejoraToolStripMenuItem.PerformClick()
-        End Using
+        Dim visto As String = MensajeDe(Function(v) v.InfromarDeUnBUGOMejoraToolStripMenuItem, "Informar de un Bug")
         Assert.Contains(TextosFormularios.TextoParaBarraTitulo(True), visto)
         Assert.Contains(SystemInformation.UserName, visto)
         Assert.Contains(SystemInformation.ComputerName, visto)
