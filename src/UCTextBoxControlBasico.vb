@@ -410,9 +410,9 @@ Friend Class UCTextBoxControlBasico
     Private Shared Sub detectarOperacionDragDropARealizar(ByRef sender As Object, ByRef e As System.Windows.Forms.DragEventArgs)
         ' KeyState is a bit mask: 1 is the left button, 4 Shift, 8 Ctrl, 32 Alt. Each case matches
         ' an exact combination, so any other button (for example right, 2) or any extra key gives
-        ' None.
+        ' None. Mono reports 0 for a plain left-button drag, so 0 is taken as 1.
         Select Case e.KeyState
-            Case 1 ' Left mouse button.
+            Case 0, 1 ' Left mouse button.
                 ' Copiar 
                 e.Effect = DragDropEffects.Copy
             Case 1 + 8 + 32 ' Ctrl + Alt + botón principal del ratón

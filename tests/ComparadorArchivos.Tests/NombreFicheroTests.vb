@@ -79,4 +79,19 @@ Public Class NombreFicheroTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub EntrarArrastrando_ElEfectoSegunBotonYTeclas()
+        Using ventana As FormMain = NuevoFormMain()
+            Dim texto As UCTextBoxControlBasico = TextoInterno(ventana.UcEscogeNombreFicheroUno)
+            Dim todos As DragDropEffects = DragDropEffects.Copy Or DragDropEffects.Move Or DragDropEffects.Link
+            ' 0 es lo que envia Mono con el boton izquierdo; 2 es el boton derecho.
+            For Each caso In {(0, DragDropEffects.Copy), (1, DragDropEffects.Copy), (1 + 8, DragDropEffects.Move),
+                              (1 + 32, DragDropEffects.Link), (2, DragDropEffects.None)}
+                Dim e As New DragEventArgs(New DataObject(DataFormats.Text, "x"), caso.Item1, 0, 0, todos, DragDropEffects.None)
+                Lanzar(texto, "OnDragEnter", e)
+                Assert.Equal(caso.Item2, e.Effect)
+            Next
+        End Using
+    End Sub
+
 End Class
