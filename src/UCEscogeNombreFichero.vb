@@ -41,7 +41,7 @@ Public Class UCEscogeNombreFichero
         RaiseEvent TextChanged(sender, e)
     End Sub
 
-    Private Sub TextBoxEntrada_TextChanged(sender As Object, e As EventArgs) Handles TextBoxEntrada.ErrorProviderChanged
+    Private Sub TextBoxEntrada_TextChanged(sender As Object, e As EventArgs) Handles TextBoxEntrada.TextChanged
         DispararEventoTextChanged(sender, e)
     End Sub
     ''' <summary>

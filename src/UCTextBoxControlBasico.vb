@@ -241,8 +241,8 @@ Friend Class UCTextBoxControlBasico
     Private Delegate Sub SetTextCallback(ByVal cadena As String)
 
     ''' <summary>
-    ''' Before the handle exists (Created is False) the assignment is silently dropped, so text set
-    ''' before the form is shown is lost.
+    ''' The write, the scroll and the repaint all run on the control's thread. Before the handle
+    ''' exists the text is set directly, so text set before the form is shown is kept.
     ''' </summary>
     Private Sub SetTextAsincrono(ByVal cadena As String)
         ' Para operar con componentes Invoke/Begin invokes
@@ -253,9 +253,9 @@ Friend Class UCTextBoxControlBasico
 
         Else
             ' En caso de estar en el mismo hilo, no se usa el delegado
-            If Me.Created Then
-                MyBase.Text = cadena
-            End If
+            MyBase.Text = cadena
+            Me.ScrollToCaret()
+            Me.Invalidate()
 
         End If
     End Sub
@@ -273,8 +273,6 @@ Friend Class UCTextBoxControlBasico
             If MyBase.Text = Valor Then Exit Property
 
             Me.SetTextAsincrono(Valor)
-            Me.ScrollToCaret()
-            Me.Invalidate()
 
         End Set
     End Property
@@ -309,11 +307,9 @@ Friend Class UCTextBoxControlBasico
             Me.Invoke(elHilo, New Object() {cadena})
 
         Else
-            ' As in SetTextAsincrono, appended output is dropped until the handle is created.
-            If Me.Created Then
-                Me.AppendText(cadena)
-                Me.ScrollToCaret()
-            End If
+            ' As in SetTextAsincrono, text appended before the handle is created is kept.
+            Me.AppendText(cadena)
+            Me.ScrollToCaret()
         End If
     End Sub
 
@@ -599,6 +595,18 @@ Friend Class UCTextBoxControlBasico
 
         ' Cleared on leave so stale text does not pop up later; an empty string shows no tooltip.
         Me._toolTipInterno.SetToolTip(Me, String.Empty)
+    End Sub
+
+    ''' <summary>
+    ''' The tooltip and the error provider are created on first use, so they are released here
+    ''' with the control.
+    ''' </summary>
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        If disposing Then
+            If Me._toolTipInterno IsNot Nothing Then Me._toolTipInterno.Dispose()
+            If Me._errorProviderInterno IsNot Nothing Then Me._errorProviderInterno.Dispose()
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
 #End Region

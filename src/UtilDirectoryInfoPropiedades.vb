@@ -18,12 +18,13 @@ Friend Class UtilDirectoryInfoPropiedades
     ''' </summary>
     ''' <param name="objFileSystemInfo">Object de tipo <see cref="FileSystemInfo"/> que apunta a un Directorio.</param>
     Public Sub New(objFileSystemInfo As FileSystemInfo)
-        ' A FileInfo, or any failure while loading, is swallowed here. The object is then left
-        ' with Nothing or partly filled fields, and the counts report 0 or partial values.
+        ' A FileInfo, or any failure while loading, reaches the caller, as in the other
+        ' constructor, so no half-filled object is returned.
         Try
             Dim objDir = DirectCast(objFileSystemInfo, DirectoryInfo)
             AuxiliarConstructores(objDir)
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -32,8 +33,8 @@ Friend Class UtilDirectoryInfoPropiedades
     ''' </summary>
     ''' <param name="objDirectorio">Object de tipo <see cref="DirectoryInfo"/> que apunta a un Directorio.</param>
     Public Sub New(objDirectorio As DirectoryInfo)
-        ' Unlike the other constructor, errors from GetDirectories/GetFiles (missing folder,
-        ' access denied, Nothing argument) reach the caller.
+        ' Errors from GetDirectories/GetFiles (missing folder, access denied, Nothing argument)
+        ' reach the caller.
         AuxiliarConstructores(objDirectorio)
     End Sub
 
@@ -137,8 +138,10 @@ Friend Class UtilDirectoryInfoPropiedades
     ''' <remarks>Devulever Un objeto de tipo <see cref="String"/>. o Vacio.</remarks>
     Public Function DirectoriosQueueToString() As String
         Using sw As New StringWriter(CultureInfo.CurrentCulture)
-            ' Needs the queue loaded. After Dispose or a failed construction
-            ' _queueDirectoryInfo is Nothing.
+            ' After Dispose _queueDirectoryInfo is Nothing, and the list is empty, as for files.
+            If _queueDirectoryInfo Is Nothing Then
+                Return String.Empty
+            End If
             For Each itemDirInfo As DirectoryInfo In _queueDirectoryInfo
                 sw.WriteLine(itemDirInfo.FullName)
             Next
@@ -290,10 +293,10 @@ Friend Class UtilDirectoryInfoPropiedades
 
             sw.WriteLine(" ---Fechas interesantes ---- ")
             ' "u" gives the culture-independent pattern yyyy-MM-dd HH:mm:ssZ, exactly 20
-            ' characters, so {0,20} adds no padding.
-            sw.WriteLine("Creación:        {0,20}  ", _directorioExaminado.CreationTime.ToString("u", OpCulture))
-            sw.WriteLine("Último acceso:   {0,20}  ", _directorioExaminado.LastAccessTime.ToString("u", OpCulture))
-            sw.WriteLine("Última escritura {0,20}  ", _directorioExaminado.LastWriteTime.ToString("u", OpCulture))
+            ' characters, so {0,20} adds no padding. The Z marks UTC, so the UTC times are read.
+            sw.WriteLine("Creación:        {0,20}  ", _directorioExaminado.CreationTimeUtc.ToString("u", OpCulture))
+            sw.WriteLine("Último acceso:   {0,20}  ", _directorioExaminado.LastAccessTimeUtc.ToString("u", OpCulture))
+            sw.WriteLine("Última escritura {0,20}  ", _directorioExaminado.LastWriteTimeUtc.ToString("u", OpCulture))
 
             sw.Flush()
             Return sw.ToString

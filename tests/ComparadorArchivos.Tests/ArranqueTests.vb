@@ -1,6 +1,7 @@
 Imports ComparadorArchivos.Util.Aplicacion
 Imports ComparadorArchivos.Util.Errores
 Imports ComparadorArchivos.Util.Formularios
+Imports ComparadorArchivos.Util.Log
 
 ''' <summary>
 ''' El arranque y el fichero de LOG en que apunta sus eventos.
@@ -35,6 +36,19 @@ Public Class ArranqueTests
         Assert.EndsWith("""texto""", mensaje.ToMensajeLog())
         Assert.EndsWith("""texto""" & Environment.NewLine, mensaje.ToInformeEventoMensaje())
         Assert.EndsWith("""texto""" & Environment.NewLine, mensaje.ToInformeFechaEventoMensaje())
+    End Sub
+
+    <Fact>
+    Public Sub SbSencillo_CierraLaLineaYSeClona()
+        Dim registro As New SbSencillo()
+        registro.LogWrite("uno")
+        registro.LogWriteFinalLinea()
+        registro.LogWriteLine("dos")
+        Assert.Equal("uno " & Environment.NewLine & "dos" & Environment.NewLine, registro.ToString())
+
+        Dim liberado As Boolean = False
+        AddHandler registro.Disposed, Sub() liberado = True
+        Assert.Equal(registro.ToString(), registro.LogClone().ToString())
     End Sub
 
     <Fact>

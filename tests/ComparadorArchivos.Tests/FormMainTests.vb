@@ -24,6 +24,9 @@ Public Class FormMainTests
 
             Comparar(ventana, a, c)
             Assert.Equal("Son diferentes", ventana.TextBoxResultado.Text)
+
+            Comparar(ventana, FicheroTemporal(New Byte() {}), FicheroTemporal(New Byte() {}))
+            Assert.Equal("Son iguales", ventana.TextBoxResultado.Text)
         End Using
     End Sub
 

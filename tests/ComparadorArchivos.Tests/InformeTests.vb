@@ -38,8 +38,8 @@ Public Class InformeTests
     <Fact>
     Public Sub Informe_ParaElListadoAlPasarDelMaximo()
         Dim resultado = Informe(Ascii("abcdef"), Ascii("ABCDEF"), 2)
-        Assert.Contains(" | [         3] | [         3] ", resultado.Item1)
-        Assert.DoesNotContain(" | [         4] | ", resultado.Item1)
+        Assert.Contains(" | [         2] | [         2] ", resultado.Item1)
+        Assert.DoesNotContain(" | [         3] | ", resultado.Item1)
         Assert.Contains("Ya se han mostrado [2] diferencias", resultado.Item1)
     End Sub
 
@@ -58,6 +58,7 @@ Public Class InformeTests
         Dim abc As String = Ascii("abc")
         Dim noExiste As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
         Assert.True(comparador.Equals(abc, Ascii("abc")))
+        Assert.True(comparador.Equals(Ascii(""), Ascii("")))
         Assert.False(comparador.Equals(abc, Ascii("abd")))
         Assert.False(comparador.Equals(abc, Ascii("abcd")))
         Assert.False(comparador.Equals(abc, noExiste))

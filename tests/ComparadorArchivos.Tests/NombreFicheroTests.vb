@@ -1,3 +1,5 @@
+Imports ComparadorArchivos.Util.IO
+
 ''' <summary>
 ''' Los trabajos del cuadro de nombre de fichero, tal como esta en la ventana principal.
 ''' </summary>
@@ -18,6 +20,32 @@ Public Class NombreFicheroTests
 
             Assert.Equal("", caja.ZText)
             Assert.False(caja.ZSetErrorIconoVisible())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Texto_AvisaDelCambioAntesDeCrearseYDesdeOtroHilo()
+        Using suelta As New UCEscogeNombreFichero()
+            Dim textoCambiado As Boolean = False
+            AddHandler suelta.TextChanged, Sub() textoCambiado = True
+            suelta.ZText = "antes.txt"
+            Assert.True(textoCambiado)
+            Assert.Equal("antes.txt", suelta.ZText)
+        End Using
+
+        Using ventana As FormMain = NuevoFormMain()
+            Dim caja As UCEscogeNombreFichero = ventana.UcEscogeNombreFicheroUno
+            Control.CheckForIllegalCrossThreadCalls = True
+            Try
+                Dim hilo As Task = Task.Run(Sub() caja.ZText = "hilo.txt")
+                Do Until hilo.IsCompleted
+                    Application.DoEvents()
+                Loop
+                hilo.Wait()
+            Finally
+                Control.CheckForIllegalCrossThreadCalls = False
+            End Try
+            Assert.Equal("hilo.txt", caja.ZText)
         End Using
     End Sub
 
@@ -56,6 +84,19 @@ Public Class NombreFicheroTests
             Assert.True(caja.ZSetErrorIconoVisible())
         End Using
         Directory.Delete(directorio)
+    End Sub
+
+    <Fact>
+    Public Sub UtilidadesDeDisco_NothingFicheroQueFaltaYFicheroPorCarpeta()
+        Dim unidad As DriveInfo = Nothing
+        Assert.False(UtilDriveInfoHelper.TryParse(CType(Nothing, String), unidad))
+        Assert.False(UtilDriveInfoHelper.Existe(CType(Nothing, String)))
+
+        Dim noExiste As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".txt")
+        Assert.Contains("Tamaño ...: 0", UtilFileInfoHelper.GenerarInformeFile(New FileInfo(noExiste)))
+
+        Dim fichero As FileSystemInfo = New FileInfo(FicheroTemporal(New Byte() {1}))
+        Assert.Throws(Of InvalidCastException)(Function() New UtilDirectoryInfoPropiedades(fichero))
     End Sub
 
     <Fact>

@@ -12,11 +12,15 @@ Public Class NotepadTests
     ''' Llama a MostarTextoToNotePad desde la carpeta dada y cierra los NotePad que haya abierto.
     ''' </summary>
     Private Shared Function Mostrar(carpeta As String, texto As String) As ValidationResult
+        Return Lanzar(carpeta, Function() WpfLanzarNotepad.MostarTextoToNotePad(texto))
+    End Function
+
+    Private Shared Function Lanzar(carpeta As String, lanzamiento As Func(Of ValidationResult)) As ValidationResult
         Dim antes As Integer() = Process.GetProcesses().Select(Function(p) p.Id).ToArray()
         Dim carpetaActual As String = Environment.CurrentDirectory
         Environment.CurrentDirectory = carpeta
         Try
-            Return WpfLanzarNotepad.MostarTextoToNotePad(texto)
+            Return lanzamiento()
         Finally
             Environment.CurrentDirectory = carpetaActual
             ' En Mono, el NotePad que se ha abierto es un proceso mono nuevo.
@@ -47,6 +51,12 @@ Public Class NotepadTests
         Dim sinNotepad As ValidationResult = Mostrar(Path.GetTempPath(), "Informe de la comparacion")
         Assert.False(sinNotepad.IsValid)
         Assert.Contains("No encuentro El fichero [NotePad.exe]", CStr(sinNotepad.ErrorContent))
+    End Sub
+
+    <Fact>
+    Public Sub LanzarNotepad_SinFicheroEsValido()
+        Assert.True(Lanzar(CarpetaPruebas, Function() WpfLanzarNotepad.TryLanzarNotepad()).IsValid)
+        Assert.False(Lanzar(Path.GetTempPath(), Function() WpfLanzarNotepad.TryLanzarNotepad()).IsValid)
     End Sub
 
 End Class

@@ -199,9 +199,9 @@ Namespace Util.Errores
             Try
                 Try
                     ' _RW1 is shared, so it orders threads of this process only; -1 waits without
-                    ' limit. A reader lock is enough for the size and date checks, and it is
-                    ' upgraded only when rotation is needed.
-                    _RW1.AcquireReaderLock(-1)
+                    ' limit. The writer lock is taken for the checks too, so a second thread checks
+                    ' only after a rotation has finished.
+                    _RW1.AcquireWriterLock(-1)
                     Fi1 = New FileInfo(nombreFicheroLog)
                     ' If the file does not exist there is nothing to rotate; the next append
                     ' creates it.
@@ -225,8 +225,9 @@ Namespace Util.Errores
                         OrElse DiferenciaDias >= 90 Then
                             ' The limit is 200 * 1024 = 204800 bytes. Days are TotalDays converted
                             ' with CType, which rounds to the nearest whole number, so 89.5 days
-                            ' already counts as 90 and rotates. The writer lock keeps appends and
-                            ' other rotations out while the file is copied and deleted.
+                            ' already counts as 90 and rotates. The writer lock, already held,
+                            ' keeps appends and other rotations out while the file is copied and
+                            ' deleted.
                             _RW1.UpgradeToWriterLock(-1)
                             ' control de que la carpeta existe
                             ' si la carpeta donde va el fichero no existe
@@ -248,7 +249,7 @@ Namespace Util.Errores
                                 MensajeLogBorrado.WriteLine("; * Con fecha " & DateTime.Now.ToUniversalTime.ToString(CultureInfo.CurrentCulture))
                                 MensajeLogBorrado.WriteLine("; * Se ha borrado del fichero LOG porque: ")
                                 '  motivo de borrado del fichero LOG
-                                If TamanioFichero > TamanioMaximoFichero Then
+                                If TamanioFichero >= TamanioMaximoFichero Then
                                     MensajeLogBorrado.WriteLine(";Se ha superado el tamaño máximo del fichero")
                                     MensajeLogBorrado.WriteLine("; * El tamaño máximo permitido es de [" & 200 & "] Kb")
                                 Else
@@ -366,8 +367,8 @@ Namespace Util.Errores
                 If Not (Fi1 Is Nothing) Then
                     Fi1 = Nothing
                 End If
-                ' ReleaseLock frees the lock whether it is still a reader lock or was upgraded to
-                ' a writer lock.
+                ' ReleaseLock frees the writer lock, also when UpgradeToWriterLock took it a
+                ' second time.
                 _RW1.ReleaseLock()
             End Try
         End Sub
@@ -615,7 +616,7 @@ Namespace Util.Errores
                         ' Controlar que si pasa de 10 se vuelva a empezar en uno
                         If TipoMensajeInt > 10 Then TipoMensajeInt = 1
                         ' introducir el mensaje
-                        mensaje.Write(" mensaje " & i.ToString(CultureInfo.CurrentCulture), CType(TipoMensajeInt, TraceEventType))
+                        mensaje.Write(" mensaje " & i.ToString(CultureInfo.CurrentCulture), CType([Enum].GetValues(GetType(TraceEventType)).GetValue(TipoMensajeInt - 1), TraceEventType))
                         ' Escribir en el log por el método alternativo con los datos a guardad del log
                         ' desde la Application
                         Write(Application.ExecutablePath, Application.ProductVersion, mensaje.ToString)

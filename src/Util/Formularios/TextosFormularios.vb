@@ -127,7 +127,7 @@ Namespace Util.Formularios
             Dim cadenaFormato As String
             Try
                 versionFichero = GetVersionAplicacion()
-                cadenaFormato = " - V.{00}.{1:00}.{2:00}.{3:00}"
+                cadenaFormato = " - V.{0:00}.{1:00}.{2:00}.{3:00}"
                 miCultura = CultureInfo.CurrentCulture
                 Dim textoPorDevolver As String = String.Format(miCultura, cadenaFormato, versionFichero.Major, versionFichero.Minor, versionFichero.Build, versionFichero.Revision)
                 Return textoPorDevolver

@@ -60,8 +60,7 @@ Public Class FileCompare
         'Cuando no se calcula la misma longitud por definición no puede ser el mismo fichero
         Try
             ' Different lengths give an answer without reading any content. Two lengths of zero
-            ' still go on to hashing, where CalculateHashFromStream raises ArgumentException for
-            ' an empty stream.
+            ' are equal without hashing (see CalcularValorEqualsUsandoHash).
             If x.Length <> y.Length Then Return False
 
             Dim css As Boolean = False
@@ -97,6 +96,9 @@ Public Class FileCompare
         ' The two streams are distinct objects here, since ReferenceEquals returned earlier, so
         ' the tasks never share a stream position.
         Dim hash2 As String = String.Empty
+
+        ' Two empty files are equal; CalculateHashFromStream refuses an empty stream.
+        If x.Length = 0 AndAlso y.Length = 0 Then Return True
 
         Dim task1 As New Task(Sub() hash1 = CalculateHashFromStream(x, New SHA1Managed()))
         Dim task2 As New Task(Sub() hash2 = CalculateHashFromStream(y, New SHA1Managed()))

@@ -145,8 +145,8 @@ Namespace Util.IO
                 salidaInforme.WriteLine("Fecha UTC ....: {0} ", DateTime.UtcNow.ToString("u", CultureInfo.CurrentCulture))
                 salidaInforme.WriteLine("Fecha Local...: {0} ", DateTime.Now.ToString("F", CultureInfo.CurrentCulture))
                 salidaInforme.WriteLine(" ---------------------------------------------- ")
-                salidaInforme.WriteLine(" Nombre fichero (1) =  {0}", x.Name)
-                salidaInforme.WriteLine(" Nombre fichero (2) =  {0}", y.Name)
+                salidaInforme.WriteLine(" Nombre fichero (1) =  {0}", x?.Name)
+                salidaInforme.WriteLine(" Nombre fichero (2) =  {0}", y?.Name)
                 salidaInforme.WriteLine(" ---------------------------------------------- ")
                 salidaInforme.WriteLine()
                 salidaInforme.WriteLine(" Iniciando el proceso ")
@@ -174,18 +174,18 @@ Namespace Util.IO
                         salidaInformePorDefecto.WriteLine(" Uno de los ficheros [y] tiene el valor Nothing")
                         salidaInformePorDefecto.WriteLine(" Por definición, cualquier objeto es mayor que un objeto nulo")
                     End If
-                    If Not x.Exists AndAlso Not y.Exists Then
+                    If x IsNot Nothing AndAlso y IsNot Nothing AndAlso Not x.Exists AndAlso Not y.Exists Then
                         salidaInformePorDefecto.WriteLine(" Ficheros iguales = |{0,-5}| ", "False")
                         salidaInformePorDefecto.WriteLine(" Los ficheros no existen en el disco")
                         salidaInformePorDefecto.WriteLine(" Por definición, dos objetos nulos son iguales")
                     End If
-                    If Not x.Exists Then
+                    If x IsNot Nothing AndAlso Not x.Exists Then
                         salidaInformePorDefecto.WriteLine(" Ficheros iguales = |{0,-5}| ", "False")
                         salidaInformePorDefecto.WriteLine(" Uno de los ficheros no existe en el disco")
                         salidaInformePorDefecto.WriteLine(" Nombre fichero =  {0}", x.Name)
                         salidaInformePorDefecto.WriteLine(" Por definición, cualquier objeto es mayor que un objeto nulo")
                     End If
-                    If Not y.Exists Then
+                    If y IsNot Nothing AndAlso Not y.Exists Then
                         salidaInformePorDefecto.WriteLine(" Ficheros iguales = |{0,-5}| ", "False")
                         salidaInformePorDefecto.WriteLine(" Uno de los ficheros no existe en el disco")
                         salidaInformePorDefecto.WriteLine(" Nombre fichero =  {0}", y.Name)
@@ -274,8 +274,8 @@ Namespace Util.IO
                     End If
 
                     salidaInforme.WriteLine(" ---------------------------------------------- ")
-                    salidaInforme.WriteLine(" Nombre fichero (1) =  {0}", x.Name)
-                    salidaInforme.WriteLine(" Nombre fichero (2) =  {0}", y.Name)
+                    salidaInforme.WriteLine(" Nombre fichero (1) =  {0}", x?.Name)
+                    salidaInforme.WriteLine(" Nombre fichero (2) =  {0}", y?.Name)
                     salidaInforme.WriteLine(" ---------------------------------------------- ")
                     salidaInforme.WriteLine()
                     salidaInforme.WriteLine(" Iniciando el proceso ")
@@ -433,9 +433,9 @@ Namespace Util.IO
                                     Else
 
                                         ' This check runs after the row for the current byte has
-                                        ' been written, so the row that pushes the count past the
-                                        ' limit is already in the report.
-                                        If countDiferencias > Me.NumeroDiferenciasQueSeImplimen Then
+                                        ' been written, so the listing stops once the row that
+                                        ' reaches the limit is in the report.
+                                        If countDiferencias >= Me.NumeroDiferenciasQueSeImplimen Then
 
                                             salidaInforme.WriteLine()
                                             salidaInforme.WriteLine(" Ya se han mostrado [{0}] diferencias. Y aparentemente existen alguna mas", Me.NumeroDiferenciasQueSeImplimen)
@@ -508,13 +508,15 @@ Namespace Util.IO
 FinDelInforme:
 
                 ' The closing progress event below reports Length of Length, so the interface
-                ' reaches 100% even when the listing stopped early or never ran.
+                ' reaches 100% even when the listing stopped early or never ran; a missing x
+                ' reports 0 of 0.
                 salidaInforme.WriteLine()
                 salidaInforme.WriteLine()
                 salidaInforme.WriteLine(" / Eof informe ")
 
                 ' Terminar la actualizacion de la interface de usuario
-                RaiseEvent PorcentajeRealizado(New Object, New PorcentajeRealizadoEventArgs(x.Length, x.Length, Me._identificacionClase))
+                Dim longitudX As Long = If(x Is Nothing, 0L, x.Length)
+                RaiseEvent PorcentajeRealizado(New Object, New PorcentajeRealizadoEventArgs(longitudX, longitudX, Me._identificacionClase))
 
                 salidaInforme.Flush()
                 Me.TextoInforme = salidaInforme.ToString()

@@ -222,9 +222,8 @@ Namespace Util.IO
                     Dim cadenaConversionRutaCorrecta As String
                     ' GetDirectoryName drops the last segment: "C:\datos\informes" gives
                     ' "C:\datos", and "C:\datos\informes\" gives "C:\datos\informes". For a root
-                    ' such as "C:\" it returns Nothing, and the constructor then throws
-                    ' ArgumentNullException, which is caught below.
-                    cadenaConversionRutaCorrecta = Path.GetDirectoryName(ruta)
+                    ' such as "C:\" it returns Nothing, and the root itself is taken.
+                    cadenaConversionRutaCorrecta = If(Path.GetDirectoryName(ruta), ruta)
 
                     ' Building a DirectoryInfo does not touch the disk, so success means the path
                     ' is well formed, not that the folder exists.

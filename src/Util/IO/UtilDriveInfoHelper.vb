@@ -75,7 +75,7 @@ Namespace Util.IO
                                         ByRef outputDriveInfo As DriveInfo) As Boolean
             Dim statusMessage As String = String.Empty
 
-            Return TryParse(ficheroOCarpeta.FullName, outputDriveInfo, statusMessage)
+            Return TryParse(ficheroOCarpeta, outputDriveInfo, statusMessage)
         End Function
 
         Public Shared Function TryParse(ficheroOCarpeta As System.IO.FileInfo,
@@ -101,7 +101,7 @@ Namespace Util.IO
                                         ByRef outputDriveInfo As DriveInfo) As Boolean
             Dim statusMessage As String = String.Empty
 
-            Return TryParse(ficheroOCarpeta.FullName, outputDriveInfo, statusMessage)
+            Return TryParse(ficheroOCarpeta, outputDriveInfo, statusMessage)
         End Function
 
         Public Shared Function TryParse(ficheroOCarpeta As System.IO.DirectoryInfo,
@@ -139,8 +139,9 @@ Namespace Util.IO
             outputMensajeError = String.Empty
             Dim rutaDriveCadena As String = String.Empty
 
-            ' Uppercasing before the checks makes "c:\" and "C:\" produce the same Name.
-            rutaDriveCadena = ruta.Trim.ToUpper(CultureInfo.CurrentCulture)
+            ' Uppercasing before the checks makes "c:\" and "C:\" produce the same Name. The
+            ' invariant culture keeps "i" as "I" in every culture; Nothing counts as empty.
+            rutaDriveCadena = If(ruta, String.Empty).Trim.ToUpper(CultureInfo.InvariantCulture)
 
             If String.IsNullOrWhiteSpace(rutaDriveCadena) = isTRUE Then
                 isThanks = False
@@ -374,7 +375,7 @@ Namespace Util.IO
             Else
                 Return String.Format(CultureInfo.CurrentCulture,
                                     " Unidad [{0}],  no existe en este ordenador [Ref (2)] ",
-                                     unidad.Name.ToString(CultureInfo.CurrentCulture))
+                                     unidad?.Name.ToString(CultureInfo.CurrentCulture))
             End If
         End Function
 

@@ -400,11 +400,10 @@ Friend Class UtilFileInfoHelper
                 sw.WriteLine("Nombre ...: {0}", objFileInfo.FullName)
 
                 ' completamos con lineas mas los datos de utilidad
-                Dim tamano As Long = objFileInfo.Length
+                Dim tamano As Long = If(objFileInfo.Exists, objFileInfo.Length, 0L)
                 ' 1048576 is 1024 × 1024, so the first figure is in mebibytes rounded to two
                 ' places. For example, 3,145,728 bytes shows as 3.00 Mb and [3,145,728 Bytes]
-                ' under en-US. Reading Length above throws FileNotFoundException for a missing
-                ' file, because nothing here checks Exists first.
+                ' under en-US. A missing file, whose Length would throw, shows 0 bytes.
                 sw.WriteLine(String.Format(strUs, "Tamaño ...: {0} Mb  [{1} Bytes] ",
                                            Math.Round(tamano / 1048576, 2).ToString("N", strUs),
                                                       tamano.ToString("N0", strUs)))
@@ -417,13 +416,14 @@ Friend Class UtilFileInfoHelper
                 ' http://www.dotnet-heaven.com/article/format-numbers-and-dates-according-to-local-culture-in-c%23
 
                 sw.WriteLine("Creación:        {0,20}  ",
-                            objFileInfo.CreationTime.ToString("u", strUs))
+                            objFileInfo.CreationTimeUtc.ToString("u", strUs))
                 ' The "u" pattern always yields 20 characters, which matches the {0,20} width, so
-                ' the three dates line up. It does not convert the value to UTC.
+                ' the three dates line up. It does not convert the value, so the UTC times are
+                ' read to keep its trailing Z true.
                 sw.WriteLine("Último acceso:   {0,20}  ",
-                            objFileInfo.LastAccessTime.ToString("u", strUs))
+                            objFileInfo.LastAccessTimeUtc.ToString("u", strUs))
                 sw.WriteLine("Última escritura {0,20}  ",
-                  objFileInfo.LastWriteTime.ToString("u", strUs))
+                  objFileInfo.LastWriteTimeUtc.ToString("u", strUs))
             End If
 
             sw.Flush()

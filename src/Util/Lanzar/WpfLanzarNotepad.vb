@@ -19,9 +19,12 @@ Namespace Util.Lanzar
         ''' IMPORTANTE - SI DA UNA EXCEPCION TRATARLA UN NIVEL PRECEDENTE.
         ''' </summary>
         Public Shared Function TryLanzarNotepad() As ValidationResult
-            ' Opens Notepad with no file. The empty text gives a zero-length temporary file, which
-            ' the overload below does not pass on, so the result returned here has IsValid False.
-            Return MostarTextoToNotePad(String.Empty)
+            ' Opens Notepad with no file. Given Nothing, the overload below starts Notepad without
+            ' a file and reports the missing argument, which is no failure here; only a missing
+            ' Notepad gives IsValid False.
+            Dim resultado As ValidationResult = TryLanzarNotepad(Nothing)
+            If resultado.IsValid OrElse CStr(resultado.ErrorContent).StartsWith("No encuentro", StringComparison.Ordinal) Then Return resultado
+            Return New ValidationResult(True, Nothing)
         End Function
 
         ''' <summary>

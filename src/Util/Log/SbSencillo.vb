@@ -221,14 +221,14 @@ Namespace Util.Log
             MyBase.New()
             ' Fails before any field is touched, so a half-copied instance is never produced.
             If objCopy Is Nothing Then Throw New ArgumentNullException("objCopy", "El objeto recibido en el constructor copia tiene un valor Nothing")
-            _appendBloqueadaLook = New Object
-            _appendLineBloqueadaLook = New Object
             Me._bloqueoProcesosEscritura = objCopy._bloqueoProcesosEscritura
             Me._caracterSeparador = objCopy._caracterSeparador
             Me._incluirFechaCompletaEncadaLinea = objCopy._incluirFechaCompletaEncadaLinea
             Me._incluirTraceEventTypeEncadaLinea = objCopy._incluirTraceEventTypeEncadaLinea
             Me._semaforoInicioLineaEncendido = objCopy._semaforoInicioLineaEncendido
             Me._elMensajeEsUnError = objCopy._elMensajeEsUnError
+            Me._incluirMarcaComentarioEncadaLinea = objCopy._incluirMarcaComentarioEncadaLinea
+            Me._marcaComentario = objCopy._marcaComentario
             ' control de nothing
             If objCopy._sb Is Nothing Then
                 Me._SB = New StringBuilder(256)
@@ -532,11 +532,12 @@ Namespace Util.Log
         ''' </summary>
         ''' <param name="texto">El texto a ser añadido al Log</param>
         Private Sub AppendBloqueada(ByVal texto As String)
-            ' Null, empty and whitespace-only fragments are dropped without raising LogChanged.
-            If String.IsNullOrWhiteSpace(texto) Then Return
+            ' Null and empty fragments are dropped without raising LogChanged. A line break is
+            ' kept, since it closes the open line.
+            If String.IsNullOrEmpty(texto) Then Return
             If Me._bloqueoProcesosEscritura Then
-                ' Fragments use a different Shared lock from whole lines.
-                SyncLock _appendBloqueadaLook
+                ' Fragments take the same Shared lock as whole lines, since both append to _SB.
+                SyncLock _appendLineBloqueadaLook
                     Me._SB.Append(texto)
                 End SyncLock
             Else
@@ -567,6 +568,7 @@ Namespace Util.Log
 
 #Region " Implementación de la interface IDisposable "
 
+        <NonSerialized()> _
         Public Event Disposed As EventHandler(Of EventArgs)
 
         Protected Sub OnDisposed()
@@ -627,7 +629,7 @@ Namespace Util.Log
         Public Function LogClone() As SbSencillo
             Dim objCopia As SbSencillo
             ' The copy is made by binary serialization, so every field must be serializable.
-            ' LogChanged is NonSerialized, so the clone starts with no LogChanged handlers.
+            ' LogChanged and Disposed are NonSerialized, so the clone starts with no handlers.
             objCopia = SbSencillo.LogClonacionProfunda(Me)
             Return objCopia
         End Function

@@ -45,7 +45,7 @@ Public Class PorcentajeRealizadoEventArgs
     Public ReadOnly Property IdentificadorMasPorcentaje As String
         Get
             Dim resul As String
-            If _identificacionObjetoLanzador.Length > 0 Then
+            If Not String.IsNullOrEmpty(_identificacionObjetoLanzador) Then
                 ' {1,3} right-aligns the percentage in three characters: identifier "a.txt" with 5
                 ' gives "a.txt .:   5 %".
                 resul = String.Format(CultureInfo.CurrentCulture, "{0} .: {1,3} %", _identificacionObjetoLanzador, ProcentajeRealizado)
