@@ -46,6 +46,7 @@ Public Class ArranqueTests
         registro.LogWriteLine("dos")
         Assert.Equal("uno " & Environment.NewLine & "dos" & Environment.NewLine, registro.ToString())
 
+        ' Un suscriptor que no se puede serializar: la copia no debe llevarlo.
         Dim liberado As Boolean = False
         AddHandler registro.Disposed, Sub() liberado = True
         Assert.Equal(registro.ToString(), registro.LogClone().ToString())
