@@ -26,29 +26,27 @@ Namespace Util.IO
         ''' </summary>
         Public Shared Function Existe(ByVal ruta As String, ByRef outputMensajeError As String) As Boolean
             Const isTRUE As Boolean = True
-            Dim isThanks As Boolean = False
-
-            Const isFALSE As Boolean = False
+            Dim resultado As Boolean = False
             Dim salidaEsCorrecta As Boolean = False
 
             outputMensajeError = String.Empty
 
-            Dim rutaEsValida As Boolean = String.IsNullOrWhiteSpace(ruta)
+            Dim rutaEnBlanco As Boolean = String.IsNullOrWhiteSpace(ruta)
 
             ' Non-blank paths go to TryParse; Nothing, empty and all-whitespace paths fall to the
             ' Else branch and return False.
-            If rutaEsValida <> isTRUE Then
+            If rutaEnBlanco <> isTRUE Then
                 Dim di As DirectoryInfo = Nothing
 
                 salidaEsCorrecta = TryParse(ruta, di, outputMensajeError)
                 If salidaEsCorrecta = True Then
-                    isThanks = Existe(di, outputMensajeError)
+                    resultado = Existe(di, outputMensajeError)
                 Else
-                    isThanks = False
+                    resultado = False
                 End If
             Else
-                If rutaEsValida = isTRUE Then
-                    isThanks = False
+                If rutaEnBlanco = isTRUE Then
+                    resultado = False
                     outputMensajeError = " ¡¡¡¡ PROBLEMA !!!" & Environment.NewLine &
                                         " NO ... El directorio NO EXISTE" & Environment.NewLine &
                                         " La cadena que contiene la ruta del directorio tiene un valor" & Environment.NewLine &
@@ -56,7 +54,7 @@ Namespace Util.IO
                 End If
             End If
 
-            Return isThanks
+            Return resultado
         End Function
 
 
@@ -69,7 +67,6 @@ Namespace Util.IO
         ''' </summary>
         Public Shared Function Existe(ByVal di As DirectoryInfo, ByRef outputMensajeError As String) As Boolean
             Const isTRUE As Boolean = True
-            Dim isThanks As Boolean
 
             outputMensajeError = String.Empty
             If di Is Nothing Then
@@ -108,26 +105,26 @@ Namespace Util.IO
         Public Shared Function CreateSiNoExiste(ByVal ruta As String,
                                                 ByRef outputMensajeError As String) As Boolean
             Const isTRUE As Boolean = True
-            Dim isThanks As Boolean
+            Dim resultado As Boolean
             Const isFALSE As Boolean = False
             Dim salidaEsCorrecta As Boolean
 
             outputMensajeError = String.Empty
 
-            Dim rutaEsValida As Boolean = String.IsNullOrWhiteSpace(ruta)
+            Dim rutaEnBlanco As Boolean = String.IsNullOrWhiteSpace(ruta)
 
-            If rutaEsValida <> isTRUE Then
+            If rutaEnBlanco <> isTRUE Then
                 Dim di As DirectoryInfo = Nothing
 
                 salidaEsCorrecta = TryParse(ruta, di, outputMensajeError)
                 If salidaEsCorrecta = True Then
-                    isThanks = CreateSiNoExiste(di, outputMensajeError)
+                    resultado = CreateSiNoExiste(di, outputMensajeError)
                 Else
-                    isThanks = isFALSE
+                    resultado = isFALSE
                 End If
             Else
-                If rutaEsValida = isTRUE Then
-                    isThanks = False
+                If rutaEnBlanco = isTRUE Then
+                    resultado = False
                     outputMensajeError = " ¡¡¡¡ PROBLEMA !!!" & Environment.NewLine &
                                          " NO ... El directorio NO puede crearse" & Environment.NewLine &
                                          " La cadena que contiene la ruta del directorio tiene un valor" & Environment.NewLine &
@@ -136,7 +133,7 @@ Namespace Util.IO
                 End If
             End If
 
-            Return isThanks
+            Return resultado
         End Function
 
 
@@ -148,7 +145,7 @@ Namespace Util.IO
         Public Shared Function CreateSiNoExiste(di As DirectoryInfo, ByRef outputMensajeError As String) As Boolean
             Const isTRUE As Boolean = True
             Const isFALSE As Boolean = False
-            Dim isThanks As Boolean
+            Dim resultado As Boolean
 
             outputMensajeError = String.Empty
             If di Is Nothing Then
@@ -168,17 +165,17 @@ Namespace Util.IO
                         outputMensajeError = " El directorio [" & di.FullName & "]" & Environment.NewLine &
                                              " se ha creado sin problemas en el disco de este ordenador"
 
-                        isThanks = isTRUE
+                        resultado = isTRUE
                     Catch exIO As IOException
                         outputMensajeError = " ¡¡¡¡ PROBLEMA !!!!  Directorio [" & di.FullName & "]" & Environment.NewLine &
                                              " El proceso de Creacion del directorio ha fallado" & Environment.NewLine &
                                              " Error:-> " & exIO.Message
-                        isThanks = isFALSE
+                        resultado = isFALSE
                     Catch ex As Exception
                         outputMensajeError = " ¡¡¡¡ PROBLEMA !!!!  Directorio [" & di.FullName & "]" & Environment.NewLine &
                                              " El proceso de Creacion del directorio ha fallado" & Environment.NewLine &
                                              " Error:-> " & ex.Message
-                        isThanks = isFALSE
+                        resultado = isFALSE
                         Throw
                     End Try
                 Case isTRUE
@@ -187,11 +184,11 @@ Namespace Util.IO
                                          " Ya existe en el disco de este ordenador" & Environment.NewLine &
                                          " Proceso --> NO ejecutado"
 
-                    isThanks = isFALSE
+                    resultado = isFALSE
 
             End Select
 
-            Return isThanks
+            Return resultado
         End Function
 
 
@@ -210,14 +207,14 @@ Namespace Util.IO
                                         ByRef outputMensajeError As String) As Boolean
             Const isTRUE As Boolean = True
             Const isFALSE As Boolean = False
-            Dim isThanks As Boolean
+            Dim resultado As Boolean
 
             outputDirectoryInfo = Nothing
             outputMensajeError = String.Empty
 
-            Dim rutaEsValida As Boolean = String.IsNullOrWhiteSpace(ruta)
+            Dim rutaEnBlanco As Boolean = String.IsNullOrWhiteSpace(ruta)
 
-            If rutaEsValida <> isTRUE Then
+            If rutaEnBlanco <> isTRUE Then
                 Try
                     Dim cadenaConversionRutaCorrecta As String
                     ' GetDirectoryName drops the last segment: "C:\datos\informes" gives
@@ -228,46 +225,46 @@ Namespace Util.IO
                     ' Building a DirectoryInfo does not touch the disk, so success means the path
                     ' is well formed, not that the folder exists.
                     outputDirectoryInfo = New DirectoryInfo(cadenaConversionRutaCorrecta)
-                    isThanks = isTRUE
+                    resultado = isTRUE
 
                 Catch exArgNull As ArgumentNullException
                     outputDirectoryInfo = Nothing
-                    isThanks = isFALSE
+                    resultado = isFALSE
                     outputMensajeError = " ¡¡¡¡ ERROR !!! --> En el proceso de conversión de la cadena " & Environment.NewLine &
                                          " que contiene la ruta al objeto [IO.DirectoryInfo] correspondiente" & Environment.NewLine &
                                          " Tipo: [ArgumentNullException] - El valor de la ruta (path) es [Nothing]."
                 Catch exSecurity As Security.SecurityException
                     outputDirectoryInfo = Nothing
-                    isThanks = isFALSE
+                    resultado = isFALSE
                     outputMensajeError = " ¡¡¡¡ ERROR !!! --> En el proceso de conversión de la cadena " & Environment.NewLine &
                                          " [" & ruta & "]" & Environment.NewLine &
                                          " que contiene la ruta al objeto [IO.DirectoryInfo] correspondiente" & Environment.NewLine &
                                          " Tipo: [SecurityException] - El llamador no dispone del permiso requerido."
                 Catch exArgument As ArgumentException
                     outputDirectoryInfo = Nothing
-                    isThanks = isFALSE
+                    resultado = isFALSE
                     outputMensajeError = " ¡¡¡¡ ERROR !!! --> En el proceso de conversión de la cadena " & Environment.NewLine &
                                          " [" & ruta & "]" & Environment.NewLine &
                                          " que contiene la ruta al objeto [IO.DirectoryInfo] correspondiente" & Environment.NewLine &
                                          " Tipo: [ArgumentException] - La ruta (path) path contiene caracteres no válidos, como:, <, > o | ."
                 Catch exPathTooLong As PathTooLongException
                     outputDirectoryInfo = Nothing
-                    isThanks = isFALSE
+                    resultado = isFALSE
                     outputMensajeError = " ¡¡¡¡ ERROR !!! --> En el proceso de conversión de la cadena " & Environment.NewLine &
                                          " [" & ruta & "]" & Environment.NewLine &
                                          " que contiene la ruta al objeto [IO.DirectoryInfo] correspondiente" & Environment.NewLine &
                                          " Tipo: [PathTooLongException] - La ruta de acceso especificada, supera la longitud máxima definida por el sistema."
                 Catch exGENERAL As Exception
                     outputDirectoryInfo = Nothing
-                    isThanks = isFALSE
+                    resultado = isFALSE
                     outputMensajeError = " ¡¡¡¡ ERROR !!! --> En el proceso de conversión de la cadena " & Environment.NewLine &
                                          " [" & ruta & "]" & Environment.NewLine &
                                          " que contiene la ruta al objeto [IO.DirectoryInfo] correspondiente" & Environment.NewLine &
                                          " Tipo: [" & exGENERAL.GetType.ToString & "] - " & exGENERAL.Message
                 End Try
             Else
-                If rutaEsValida = isTRUE Then
-                    isThanks = False
+                If rutaEnBlanco = isTRUE Then
+                    resultado = False
                     outputMensajeError = " ¡¡¡¡ ERROR !!! --> En el proceso de conversión de la cadena " & Environment.NewLine &
                                          " que contiene la ruta al objeto [IO.DirectoryInfo] correspondiente" & Environment.NewLine &
                                          " Tipo: [ArgumentException] - El valor de la ruta (path) es:." & Environment.NewLine &
@@ -275,7 +272,7 @@ Namespace Util.IO
                 End If
             End If
 
-            Return isThanks
+            Return resultado
         End Function
 
     End Class

@@ -55,19 +55,19 @@ Namespace Util.IO
         Public Shared Function TryParse(ficheroOCarpeta As System.IO.FileSystemInfo,
                                         ByRef outputDriveInfo As DriveInfo,
                                         ByRef outputMensajeError As String) As Boolean
-            Dim isThanks As Boolean
+            Dim resultado As Boolean
 
             If ficheroOCarpeta Is Nothing Then
-                isThanks = False
+                resultado = False
                 outputMensajeError = " ¡¡¡¡ ERROR !!! --> En el proceso de conversión de la cadena " & Environment.NewLine &
                                      " que contiene la ruta al objeto [System.IO.DriveInfo] correspondiente" & Environment.NewLine &
                                      " Tipo: [ArgumentException] - El valor de la ruta (path) es:." & Environment.NewLine &
                                      " [Nothing], [Empty], o [es toda espacios en blanco]."
             Else
-                isThanks = TryParse(ficheroOCarpeta.FullName, outputDriveInfo, outputMensajeError)
+                resultado = TryParse(ficheroOCarpeta.FullName, outputDriveInfo, outputMensajeError)
             End If
 
-            Return isThanks
+            Return resultado
         End Function
 
 
@@ -81,19 +81,19 @@ Namespace Util.IO
         Public Shared Function TryParse(ficheroOCarpeta As System.IO.FileInfo,
                                         ByRef outputDriveInfo As DriveInfo,
                                         ByRef outputMensajeError As String) As Boolean
-            Dim isThanks As Boolean
+            Dim resultado As Boolean
 
             If ficheroOCarpeta Is Nothing Then
-                isThanks = False
+                resultado = False
                 outputMensajeError = " ¡¡¡¡ ERROR !!! --> En el proceso de conversión de la cadena " & Environment.NewLine &
                                      " que contiene la ruta al objeto [IO.FileInfo] correspondiente" & Environment.NewLine &
                                      " Tipo: [ArgumentException] - El valor de la ruta (path) es:." & Environment.NewLine &
                                      " [Nothing], [Empty], o [es toda espacios en blanco]."
             Else
-                isThanks = TryParse(ficheroOCarpeta.FullName, outputDriveInfo, outputMensajeError)
+                resultado = TryParse(ficheroOCarpeta.FullName, outputDriveInfo, outputMensajeError)
             End If
 
-            Return isThanks
+            Return resultado
         End Function
 
 
@@ -107,19 +107,19 @@ Namespace Util.IO
         Public Shared Function TryParse(ficheroOCarpeta As System.IO.DirectoryInfo,
                                         ByRef outputDriveInfo As DriveInfo,
                                         ByRef outputMensajeError As String) As Boolean
-            Dim isThanks As Boolean
+            Dim resultado As Boolean
 
             If ficheroOCarpeta Is Nothing Then
-                isThanks = False
+                resultado = False
                 outputMensajeError = " ¡¡¡¡ ERROR !!! --> En el proceso de conversión de la cadena " & Environment.NewLine &
                                      " que contiene la ruta al objeto [IO.FileInfo] correspondiente" & Environment.NewLine &
                                      " Tipo: [ArgumentException] - El valor de la ruta (path) es:." & Environment.NewLine &
                                      " [Nothing], [Empty], o [es toda espacios en blanco]."
             Else
-                isThanks = TryParse(ficheroOCarpeta.FullName, outputDriveInfo, outputMensajeError)
+                resultado = TryParse(ficheroOCarpeta.FullName, outputDriveInfo, outputMensajeError)
             End If
 
-            Return isThanks
+            Return resultado
         End Function
 
 
@@ -131,7 +131,7 @@ Namespace Util.IO
                                         ByRef outputDriveInfo As DriveInfo,
                                         ByRef outputMensajeError As String) As Boolean
             Const isTRUE As Boolean = True
-            Dim isThanks As Boolean
+            Dim resultado As Boolean
             Dim salidaEsCorrectaLetraUnidad As Boolean = isTRUE
             Dim salidaProcessCorrect As Boolean
 
@@ -144,7 +144,7 @@ Namespace Util.IO
             rutaDriveCadena = If(ruta, String.Empty).Trim.ToUpper(CultureInfo.InvariantCulture)
 
             If String.IsNullOrWhiteSpace(rutaDriveCadena) = isTRUE Then
-                isThanks = False
+                resultado = False
                 outputMensajeError = " ¡¡¡¡ ERROR !!! --> En el proceso de conversión de la cadena " & Environment.NewLine &
                                      " que contiene la ruta al objeto [System.IO.DriveInfo] correspondiente" & Environment.NewLine &
                                      " Tipo: [ArgumentException] - El valor de la ruta (path) es:." & Environment.NewLine &
@@ -224,10 +224,10 @@ Namespace Util.IO
                 End If
 
 
-                isThanks = salidaProcessCorrect
+                resultado = salidaProcessCorrect
             End If
 
-            Return isThanks
+            Return resultado
         End Function
 
 #End Region
@@ -239,7 +239,7 @@ Namespace Util.IO
         ''' A listed drive need not be ready, for example an empty card reader.
         ''' </summary>
         Public Shared Function Existe(ByVal ruta As String) As Boolean
-            Dim isThanks As Boolean
+            Dim resultado As Boolean
             Dim driveOK As Boolean
 
             Dim listaDiscos As System.IO.DriveInfo() = System.IO.DriveInfo.GetDrives()
@@ -248,7 +248,7 @@ Namespace Util.IO
             driveOK = TryParse(ruta, unidadBuscar)
 
             If driveOK = True Then
-                isThanks = False
+                resultado = False
 
                 For Each unidad In listaDiscos
                     ' Both names are uppercased, so a difference in letter case never causes a
@@ -256,16 +256,16 @@ Namespace Util.IO
                     If unidad.Name.ToString(CultureInfo.CurrentCulture).ToUpper(CultureInfo.CurrentCulture) _
                         = unidadBuscar.Name.ToString(CultureInfo.CurrentCulture).ToUpper(CultureInfo.CurrentCulture) Then
 
-                        isThanks = True
+                        resultado = True
                         Exit For
                     End If
                 Next
 
             Else
-                isThanks = False
+                resultado = False
             End If
 
-            Return isThanks
+            Return resultado
         End Function
 
         ''' <summary>
