@@ -63,11 +63,7 @@ Public Class FileCompare
             ' are equal without hashing (see CalcularValorEqualsUsandoHash).
             If x.Length <> y.Length Then Return False
 
-            Dim css As Boolean = False
-
-            css = CalcularValorEqualsUsandoHash(x, y)
-
-            Return css
+            Return CalcularValorEqualsUsandoHash(x, y)
 
         Catch ex As Exception
             ' No podemos calcular su hash, posiblemente se halla  cerrado el raton por el otro
@@ -148,7 +144,7 @@ Public Class FileCompare
             Dim value As Byte
 
             'creamos el hasch
-            algoritmoHash = algoritmoCriptografico.ComputeHash(CType(fs, Stream))
+            algoritmoHash = algoritmoCriptografico.ComputeHash(fs)
 
             Using StrWr As New StringWriter(System.Globalization.CultureInfo.CurrentCulture)
                 For Each value In algoritmoHash
