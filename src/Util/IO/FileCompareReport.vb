@@ -376,8 +376,8 @@ Namespace Util.IO
                             y.Position = 0
 
 
-                            Dim posicionFichero1 As Integer = 0
-                            Dim posicionFichero2 As Integer = 0
+                            Dim byteFichero1 As Integer = 0
+                            Dim byteFichero2 As Integer = 0
 
                             Dim valor1 As Char = " "c
                             Dim valor2 As Char = " "c
@@ -394,12 +394,11 @@ Namespace Util.IO
                                 Do While (x.Position < x.Length)
 
                                     ' ReadByte returns the byte value in the range 0 to 255, or -1
-                                    ' at end of stream. These variables hold byte values, not
-                                    ' offsets.
-                                    posicionFichero1 = x.ReadByte
-                                    posicionFichero2 = y.ReadByte
+                                    ' at end of stream.
+                                    byteFichero1 = x.ReadByte
+                                    byteFichero2 = y.ReadByte
 
-                                    If posicionFichero1 <> posicionFichero2 Then
+                                    If byteFichero1 <> byteFichero2 Then
 
                                         countDiferencias += 1
 
@@ -407,14 +406,14 @@ Namespace Util.IO
                                         ' shown as a blank so each difference stays on one report
                                         ' line. Higher values become the Char with the same code;
                                         ' for example, 65 prints as A.
-                                        If posicionFichero1 > 32 Then
-                                            valor1 = Convert.ToChar(posicionFichero1)
+                                        If byteFichero1 > 32 Then
+                                            valor1 = Convert.ToChar(byteFichero1)
                                         Else
                                             valor1 = " "c
                                         End If
 
-                                        If posicionFichero2 > 32 Then
-                                            valor2 = Convert.ToChar(posicionFichero2)
+                                        If byteFichero2 > 32 Then
+                                            valor2 = Convert.ToChar(byteFichero2)
                                         Else
                                             valor2 = " "c
                                         End If
@@ -423,7 +422,7 @@ Namespace Util.IO
                                         ' reported position is 1-based. A difference in the very
                                         ' first byte is listed at position 1, and one in the tenth
                                         ' byte at position 10.
-                                        salidaInforme.WriteLine(" | [{0,10}] | [{1,10}] | [{2,3}] [{3}],  [{4,3}] [{5}] ", countDiferencias, x.Position, posicionFichero1, valor1, posicionFichero2, valor2)
+                                        salidaInforme.WriteLine(" | [{0,10}] | [{1,10}] | [{2,3}] [{3}],  [{4,3}] [{5}] ", countDiferencias, x.Position, byteFichero1, valor1, byteFichero2, valor2)
                                     End If
 
 
