@@ -60,8 +60,8 @@ Namespace Util.Log
         Private _semaforoInicioLineaEncendido As Boolean
         Private _incluirMarcaComentarioEncadaLinea As Boolean = False
         Private _marcaComentario As String = "' "
-        Private Shared _appendLineBloqueadaLook As New Object
-        Private Shared _appendBloqueadaLook As New Object
+        Private Shared _appendLineBloqueadaLock As New Object
+        Private Shared _appendBloqueadaLock As New Object
 #End Region  ' Atributos privadas de la clase
 
 #Region " Propiedades de la clase "
@@ -230,13 +230,13 @@ Namespace Util.Log
             Me._incluirMarcaComentarioEncadaLinea = objCopy._incluirMarcaComentarioEncadaLinea
             Me._marcaComentario = objCopy._marcaComentario
             ' control de nothing
-            If objCopy._sb Is Nothing Then
+            If objCopy._SB Is Nothing Then
                 Me._SB = New StringBuilder(256)
             Else
-                If objCopy._sb.ToString.Length = 0 Then
+                If objCopy._SB.ToString.Length = 0 Then
                     Me._SB = New StringBuilder(256)
                 Else
-                    Me._SB = New StringBuilder(objCopy._sb.ToString)
+                    Me._SB = New StringBuilder(objCopy._SB.ToString)
                 End If
             End If
         End Sub
@@ -450,7 +450,7 @@ Namespace Util.Log
             If Me._bloqueoProcesosEscritura Then
                 ' The lock object is Shared, so with locking on, whole-line appends from every
                 ' instance take turns on it.
-                SyncLock _appendLineBloqueadaLook
+                SyncLock _appendLineBloqueadaLock
                     If Me.LogIncluirMarcaComentarioEncadaLinea Then
                         Me._SB.Append(Me.LogMarcaComentario)
                     End If
@@ -537,7 +537,7 @@ Namespace Util.Log
             If String.IsNullOrEmpty(texto) Then Return
             If Me._bloqueoProcesosEscritura Then
                 ' Fragments take the same Shared lock as whole lines, since both append to _SB.
-                SyncLock _appendLineBloqueadaLook
+                SyncLock _appendLineBloqueadaLock
                     Me._SB.Append(texto)
                 End SyncLock
             Else
