@@ -192,9 +192,9 @@ Friend Class UtilDirectoryInfoPropiedades
         ' last.
         FicherosCarga(objDirectorio, _queueFileInfo)
 
-        Dim itemDirInfo As FileInfo
-        For Each itemDirInfo In objDirectorio.GetFiles
-            _queueFileInfo.Enqueue(itemDirInfo)
+        Dim itemFileInfo As FileInfo
+        For Each itemFileInfo In objDirectorio.GetFiles
+            _queueFileInfo.Enqueue(itemFileInfo)
         Next
     End Sub
 
@@ -202,18 +202,18 @@ Friend Class UtilDirectoryInfoPropiedades
     ''' @brief Realiza un llamada recursiva a todos los subdirectorios que cuelgan.
     ''' </summary>
     ''' <param name="objDirectorio">Referencia al directorio que estamos "tratando".</param>
-    ''' <param name="_ListaFileInfo">Lista de tipo <see cref="Queue"/></param>
-    Private Sub FicherosCarga(objDirectorio As DirectoryInfo, ByRef _ListaFileInfo As Queue(Of FileInfo))
+    ''' <param name="listaFicheros">Lista de tipo <see cref="Queue"/></param>
+    Private Sub FicherosCarga(objDirectorio As DirectoryInfo, ByRef listaFicheros As Queue(Of FileInfo))
         Dim itemDirInfo As DirectoryInfo
         For Each itemDirInfo In objDirectorio.GetDirectories
             ' --- LLAMADA RECURSIVA
-            FicherosCarga(itemDirInfo, _ListaFileInfo)
+            FicherosCarga(itemDirInfo, listaFicheros)
 
             ' --- AÑADIMOS LOS INDIVIDUALES DE CADA UNO.
             Dim itemFileInfo As FileInfo
             ' Each subdirectory's files are added after those of all its descendants.
             For Each itemFileInfo In itemDirInfo.GetFiles
-                _ListaFileInfo.Enqueue(itemFileInfo)
+                listaFicheros.Enqueue(itemFileInfo)
             Next
         Next
     End Sub
@@ -262,8 +262,8 @@ Friend Class UtilDirectoryInfoPropiedades
             Return String.Empty
         End If
         Using sw As New StringWriter(CultureInfo.CurrentCulture)
-            For Each itemDirInfo As FileInfo In _queueFileInfo
-                sw.WriteLine(itemDirInfo.FullName)
+            For Each itemFileInfo As FileInfo In _queueFileInfo
+                sw.WriteLine(itemFileInfo.FullName)
             Next
             sw.Flush()
             Return sw.ToString

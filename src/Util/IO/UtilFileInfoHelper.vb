@@ -386,9 +386,9 @@ Friend Class UtilFileInfoHelper
     Public Shared Function GenerarInformeFile(ByVal objFileInfo As System.IO.FileInfo) As String
         ' The current culture drives both the number and the date formatting below, so separators
         ' follow the user's regional settings.
-        Dim strUs As IFormatProvider = Globalization.CultureInfo.CurrentCulture
+        Dim OpCulture As IFormatProvider = Globalization.CultureInfo.CurrentCulture
 
-        Using sw As New StringWriter(strUs)
+        Using sw As New StringWriter(OpCulture)
 
             ' A Nothing argument still produces a report, made of a single warning line, rather
             ' than an exception.
@@ -404,9 +404,9 @@ Friend Class UtilFileInfoHelper
                 ' 1048576 is 1024 × 1024, so the first figure is in mebibytes rounded to two
                 ' places. For example, 3,145,728 bytes shows as 3.00 Mb and [3,145,728 Bytes]
                 ' under en-US. A missing file, whose Length would throw, shows 0 bytes.
-                sw.WriteLine(String.Format(strUs, "Tamaño ...: {0} Mb  [{1} Bytes] ",
-                                           Math.Round(tamano / 1048576, 2).ToString("N", strUs),
-                                                      tamano.ToString("N0", strUs)))
+                sw.WriteLine(String.Format(OpCulture, "Tamaño ...: {0} Mb  [{1} Bytes] ",
+                                           Math.Round(tamano / 1048576, 2).ToString("N", OpCulture),
+                                                      tamano.ToString("N0", OpCulture)))
 
                 ' separador / titulo
                 sw.WriteLine(" ---Fechas interesantes ---- ")
@@ -416,14 +416,14 @@ Friend Class UtilFileInfoHelper
                 ' http://www.dotnet-heaven.com/article/format-numbers-and-dates-according-to-local-culture-in-c%23
 
                 sw.WriteLine("Creación:        {0,20}  ",
-                            objFileInfo.CreationTimeUtc.ToString("u", strUs))
+                            objFileInfo.CreationTimeUtc.ToString("u", OpCulture))
                 ' The "u" pattern always yields 20 characters, which matches the {0,20} width, so
                 ' the three dates line up. It does not convert the value, so the UTC times are
                 ' read to keep its trailing Z true.
                 sw.WriteLine("Último acceso:   {0,20}  ",
-                            objFileInfo.LastAccessTimeUtc.ToString("u", strUs))
+                            objFileInfo.LastAccessTimeUtc.ToString("u", OpCulture))
                 sw.WriteLine("Última escritura {0,20}  ",
-                  objFileInfo.LastWriteTimeUtc.ToString("u", strUs))
+                  objFileInfo.LastWriteTimeUtc.ToString("u", OpCulture))
             End If
 
             sw.Flush()
