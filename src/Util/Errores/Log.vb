@@ -378,8 +378,8 @@ Namespace Util.Errores
         ''' </Resumen>
         ''' ----------------------------------------------------------------------
         Private Shared Sub ProcesoEscribirLogEnElFichero(ByVal nombreFicheroLog As String, ByVal mensajeLog As String)
-            Dim fs6 As FileStream = Nothing
-            Dim SW6 As StreamWriter = Nothing
+            Dim fs As FileStream = Nothing
+            Dim SW As StreamWriter = Nothing
             Try
                 ' Waits without limit for exclusive access, so no rotation can copy or delete the
                 ' file while it is open for appending. FileMode.Append also creates the file when
@@ -387,19 +387,19 @@ Namespace Util.Errores
                 _RW1.AcquireWriterLock(-1)
                 ' si hay un fichero mantenimiento hecho lo siguiente es
                 ' volver a escribir el texto.
-                fs6 = New FileStream(nombreFicheroLog, FileMode.Append, FileAccess.Write)
-                SW6 = New StreamWriter(fs6, System.Text.Encoding.Default)
-                SW6.Write(mensajeLog)
+                fs = New FileStream(nombreFicheroLog, FileMode.Append, FileAccess.Write)
+                SW = New StreamWriter(fs, System.Text.Encoding.Default)
+                SW.Write(mensajeLog)
                 ' At most one line break is added, and only when the text lacks one. "abc" is
                 ' stored as "abc" plus NewLine, "abc" plus NewLine is stored unchanged, and a text
                 ' of three NewLines stays as three blank lines.
                 If Not mensajeLog.EndsWith(Environment.NewLine, StringComparison.CurrentCulture) Then
-                    SW6.WriteLine()
+                    SW.WriteLine()
                 End If
-                SW6.Flush()
-                fs6.Flush()
-                SW6.Close()
-                fs6.Close()
+                SW.Flush()
+                fs.Flush()
+                SW.Close()
+                fs.Close()
             Catch ex As Exception
                 Using Informe As New StringWriter(CultureInfo.CurrentCulture)
                     Informe.WriteLine("-----------------------------------------------------")
@@ -415,13 +415,13 @@ Namespace Util.Errores
             Finally
                 ' Dispose here also covers the error path, where the Close calls above were never
                 ' reached.
-                If Not (SW6 Is Nothing) Then
-                    SW6.Dispose()
-                    SW6 = Nothing
+                If Not (SW Is Nothing) Then
+                    SW.Dispose()
+                    SW = Nothing
                 End If
-                If Not (fs6 Is Nothing) Then
-                    fs6.Dispose()
-                    fs6 = Nothing
+                If Not (fs Is Nothing) Then
+                    fs.Dispose()
+                    fs = Nothing
                 End If
                 ' quitar la restricción de acceso al fichero LOG
                 _RW1.ReleaseWriterLock()

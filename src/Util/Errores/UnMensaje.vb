@@ -210,17 +210,17 @@ Public Class UnMensaje
     '''     Fecha | Usuario | Maquina | TxtMensaje
     ''' </summary>
     Public Function ToCsv() As String
-        Dim commaspearatedValue As String = Me.ToString
+        Dim commaSeparatedValue As String = Me.ToString
 
-        If commaspearatedValue.Length > 0 Then
+        If commaSeparatedValue.Length > 0 Then
             ' ToString ends with a closing quote, so a non-empty entry always gets exactly one
             ' line break here, while an empty entry stays empty.
-            If Not commaspearatedValue.EndsWith(Environment.NewLine, StringComparison.CurrentCulture) Then
-                commaspearatedValue += Environment.NewLine
+            If Not commaSeparatedValue.EndsWith(Environment.NewLine, StringComparison.CurrentCulture) Then
+                commaSeparatedValue += Environment.NewLine
             End If
         End If
 
-        Return commaspearatedValue
+        Return commaSeparatedValue
     End Function
 
     ''' <summary>

@@ -34,7 +34,7 @@ Namespace Util.Lanzar
         ''' <param name="NombreFicheroCompleto">Datos en SysFileInfo del fichero a lanzar</param>
         ''' <remarks>Lanza NotePad con un fichero.</remarks>
         Public Shared Function TryLanzarNotepad(NombreFicheroCompleto As FileInfo) As ValidationResult
-            Dim NotepadNoExiste As Boolean = True
+            Dim ExisteEsCorrecto As Boolean = True
 
             ' ---  LOCALIZAR NOTEPAD.EXE EN EL DIRECTORIO DEL SISTEMA
             Dim NotepadInfoFile As New FileInfo(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.System), "notepad.exe"))
@@ -71,7 +71,7 @@ Namespace Util.Lanzar
                     Else
                         ' In this branch both values are True, so the zero-length check always
                         ' runs for an existing file.
-                        If ItExists = NotepadNoExiste Then
+                        If ItExists = ExisteEsCorrecto Then
                             If NombreFicheroCompleto.Length = 0 Then
                                 Using sw As New StringWriter(CultureInfo.CurrentCulture)
                                     sw.WriteLine("El fichero SI existe en el disco pero esta vacio")

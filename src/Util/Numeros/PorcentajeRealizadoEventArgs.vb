@@ -202,12 +202,12 @@ Public Class PorcentajeRealizadoEventArgs
     End Sub
 
     ' IDisposable agregado por Visual Basic. Cambiar esta rutina para depurar correctamente.
-    Protected Overridable Overloads Sub Dispose(ByVal bFlag As Boolean)
-        If Not Me._disposedValue Then    ' if
+    Protected Overridable Overloads Sub Dispose(ByVal disposing As Boolean)
+        If Not Me._disposedValue Then
             ' The flag is set before anything else so a second call, including one from a Disposed
             ' handler, does nothing.
             Me._disposedValue = True
-            If bFlag Then
+            If disposing Then
                 ' Only the explicit path suppresses finalization and zeroes the values, after
                 ' which ProcentajeRealizado reports 0.
                 GC.SuppressFinalize(Me)
