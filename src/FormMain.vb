@@ -7,7 +7,7 @@ Public Class FormMain
 
     Dim WithEvents _objComparador As New FileCompareReport
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.UcStatusStrip1.BackColor = Me.BackColor
         ' If the title is empty, the assembly name without its extension is used.

@@ -4,7 +4,7 @@ Imports ComparadorArchivos.Util.Formularios
 
 Friend Class FormMainAyudaContenido
 
-    Private Sub FormPruebasAyudaContenido_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FormMainAyudaContenido_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' ---  FIJAR EL TITULO DEL FORMULARIO
         Me.Text = "Ayuda - " & TextosFormularios.TextoParaBarraTitulo()
         ' Must be set before TextoAyuda runs, because the help text starts with this label's text.
