@@ -61,7 +61,6 @@ Namespace Util.Log
         Private _incluirMarcaComentarioEncadaLinea As Boolean = False
         Private _marcaComentario As String = "' "
         Private Shared _appendLineBloqueadaLock As New Object
-        Private Shared _appendBloqueadaLock As New Object
 #End Region  ' Atributos privadas de la clase
 
 #Region " Propiedades de la clase "
